@@ -274,7 +274,7 @@ Public Class F_Main
     ' For example, "C:\Program Files\TORTERIOAcadAppsBaseNET\JalvoDor" resolves to "C:\Program
     ' Files\TORTERIOAcadAppsBaseNET". The name test at 241 depends on this resolving to the
     ' parent.
-    Dim tmpTORTERIOAcadAppsPath As String = My.Computer.FileSystem.CombinePath(My.Application.Info.DirectoryPath, "..")
+    Dim tmpTORTERIOAcadAppsPath As String = My.Computer.FileSystem.GetParentPath(My.Application.Info.DirectoryPath)
     Dim RetVal_TORTERIOApplicationsDirectoriy As String = ""
 
     ' Stored without a trailing backslash. Callers that need one append it (733, 755).
