@@ -582,6 +582,8 @@ Public Class F_Main
       End If
     End If
 
+    checkAcadAppReadyForInstall()
+
     If TORTERIOTools.TORTERIOMessaging.MessagesLastID > LastMsgID Then
       TORTERIOTools.TORTERIOMessaging.MessagesShow(LastMsgID) 'Show all new messages, only messages from now on!
     End If
