@@ -827,7 +827,7 @@ Public Class F_Main
           If Not actUpdatefile.ToUpper Like "*\UPDATE\TORTERIO_UpdateParam.cfg".ToUpper Then 'Do not list the updating tool itself
             ' With base "C:\Base\", the file "C:\Base\ModA\Sub\TORTERIO_UpdateParam.cfg" gives
             ' "ModA\Sub".
-            Dim actDirName As String = Mid(Strings.Left(actUpdatefile, actUpdatefile.LastIndexOf("\")), UpdateDirName.Length + 1)
+            Dim actDirName As String = Mid(Strings.Left(actUpdatefile, actUpdatefile.LastIndexOf(IO.Path.DirectorySeparatorChar)), UpdateDirName.Length + 1)
             CHKLST_TORTERIOUpdate_ApplicationsToUpdate.Items.Add(actDirName, True)
           End If
         Next
@@ -847,7 +847,7 @@ Public Class F_Main
         If My.Computer.FileSystem.FileExists(FullFileName) Then
           pTORTERIOAcadAppsBaseNETPath = TORTERIOAcadAppsBaseNETPath
           If Not pTORTERIOAcadAppsBaseNETPath.EndsWith("\") Then pTORTERIOAcadAppsBaseNETPath &= "\"
-          pDirName = Strings.Left(FullFileName, FullFileName.LastIndexOf("\"))
+          pDirName = Strings.Left(FullFileName, FullFileName.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
           Dim TmpFileContent As String = My.Computer.FileSystem.ReadAllText(FullFileName, System.Text.Encoding.Default)
           If TmpFileContent.Trim.Length > 0 Then
@@ -1011,7 +1011,7 @@ Public Class F_Main
               If tmpLine.Length > 0 Then
                 ' The +1 keeps the trailing backslash. "C:\Base\ModA\TORTERIOWinReg.bat" gives
                 ' "C:\Base\ModA\".
-                Dim RunCmd As String = Replace(tmpLine, "%1", Strings.Left(tmpRegFile, tmpRegFile.LastIndexOf("\"c) + 1))
+                Dim RunCmd As String = Replace(tmpLine, "%1", Strings.Left(tmpRegFile, tmpRegFile.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1))
                 ' Shell with a 20000 ms timeout returns 0 only if the command finishes within 20
                 ' seconds; otherwise it returns the process ID. A non-zero value therefore means
                 ' the timeout ran out, not that the command reported an error.
