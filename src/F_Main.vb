@@ -90,10 +90,8 @@ Public Class F_Main
 
       pResStringsObj = New TORTERIOTools.TORTERIOResStrings
       Dim ResDatabaseFullFileName As String = ""
-      ' The base is the text before the first backslash, the drive part only ("C:" for
-      ' "C:\A\B.exe"), not the exe folder. A path without a backslash makes Left throw, and the
-      ' catch logs it as a text message.
-      ResDatabaseFullFileName = My.Computer.FileSystem.CombinePath(Strings.Left(pExeFullFileName, pExeFullFileName.IndexOf("\")), "resources\res.mdb")
+      ' The base is the exe folder ("C:\A" for "C:\A\B.exe").
+      ResDatabaseFullFileName = My.Computer.FileSystem.CombinePath(My.Computer.FileSystem.GetParentPath(pExeFullFileName), "resources\res.mdb")
 
       pResStringsObj.setResDatabase(ResDatabaseFullFileName, getAppInfo_LanguageCode("en-US"), True) 'if nothing selected, then use language "en-US"
     Catch ex As Exception

@@ -31,6 +31,9 @@ Namespace TORTERIOTools
             pTexts.Clear()
             pKeyIsDefaultText = KeyIsDefaultText
 
+            ' Mono's OleDbConnection throws in its constructor and again in its finalizer, which ends
+            ' the program, so a connection is made only for a file that is there.
+            If Not My.Computer.FileSystem.FileExists(ResDatabaseFullFileName) Then Throw New IO.FileNotFoundException("Resource database not found: " & ResDatabaseFullFileName)
             Dim Connection As New OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & ResDatabaseFullFileName)
             Connection.Open()
             pConnection = Connection

@@ -41,12 +41,20 @@ Public Class JobTests
     <Fact>
     Public Sub Job2_ChosenLanguageIsStoredAndKept()
         TORTERIO.My.Settings.TORTERIOAppLanguage = ""
+        ' The texts are read from resources\res.mdb beside the exe; where it cannot be read, the
+        ' logged failure is the one of opening that file.
+        Dim Expected As Exception = Record.Exception(Sub() Call New TORTERIOResStrings().setResDatabase(TORTERIO.My.Computer.FileSystem.CombinePath(ExeDir, "resources\res.mdb"), "de-AT", True))
+        Dim Log As New IO.StringWriter
+        Dim Listener As New TextWriterTraceListener(Log)
+        Trace.Listeners.Add(Listener)
         Run(Sub(Frm)
                 Frm.COMB_BasicOptions_SelectLanguage.SelectedIndex = 1
                 Assert.Equal("de-AT", TORTERIO.My.Settings.TORTERIOAppLanguage)
                 Assert.Equal(State.isOK, Frm.TriState_BasicOptions_SelectLanguage.CurrentState)
                 Assert.True(Frm.CMD_AcadCfg.Enabled AndAlso Frm.CMD_TORTERIOUpdate.Enabled)
             End Sub)
+        Trace.Listeners.Remove(Listener)
+        Assert.Contains("(TORTERIO.F_Main.InitializeValues_ResStrings) | " & Expected.Message, Log.ToString)
         Run(Sub(Frm) Assert.Equal("German / Deutsch", Frm.COMB_BasicOptions_SelectLanguage.Text))
     End Sub
 
