@@ -732,6 +732,8 @@ Public Class F_Main
           MsgBox(getResStr("No update-information found (based on installed TORTERIO-Applications/-modules)") & vbNewLine & vbNewLine & Err.Description)
           RetVal = False
         End If
+      Else
+        RetVal = False
       End If
 
       If RetVal Then
