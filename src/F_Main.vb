@@ -969,6 +969,12 @@ Public Class F_Main
     ' Errors are ignored here, because this also runs while the form is closing, when Invoke could
     ' fail.
     On Error Resume Next
+    ' The Exited event is raised on a worker thread. The handler moves to the UI thread, so the
+    ' field is not released while a click handler there is using it.
+    If Me.InvokeRequired Then
+      Me.Invoke(New EventHandler(AddressOf pAcadProcess_Exited), sender, e)
+      Exit Sub
+    End If
     ' A process that is still running is kept, and so is its handler. Only an exited process is
     ' unhooked and released.
     If pAcadProcess IsNot Nothing AndAlso pAcadProcess.HasExited Then
@@ -979,9 +985,8 @@ Public Class F_Main
     End If
 
     If sender IsNot Nothing Then
-      ' The Exited event is raised on a worker thread, so the reconnect is marshalled to the UI
-      ' thread through the delegate. The delegate is assigned at 457 before events are enabled, so
-      ' it is set whenever the process has raised the event.
+      ' The reconnect goes through the delegate. The delegate is assigned at 457 before events are
+      ' enabled, so it is set whenever the process has raised the event.
       Me.Invoke(pAcadExitedDelegate)
     Else
       checkAcadStarted()
