@@ -199,16 +199,18 @@ Friend Class JalvoDor_GlobalLibFunctions
             End If
             aPth &= "..."
 
-            ' These calls sit outside the Try, so their exceptions reach the caller.
+            ' The Catch leaves out the opening of the document and the reading of TRUSTEDPATHS, so
+            ' their exceptions reach the caller; Finally closes the document in any case.
             aDoc = AcadApp.documents.add
-            Dim TrustedPaths As String = aDoc.GetVariable("TRUSTEDPATHS")
+            Dim TrustedPaths As String = Nothing
 
             Try
+                TrustedPaths = aDoc.GetVariable("TRUSTEDPATHS")
                 If (";" & TrustedPaths.ToUpper() & ";").IndexOf(";" & aPth.ToUpper() & ";") < 0 Then
                     aDoc.setvariable("TRUSTEDPATHS", TrustedPaths & ";" & aPth)
                 End If
                 addAcadTrustedPath = True
-            Catch ex As Exception
+            Catch ex As Exception When TrustedPaths IsNot Nothing
             Finally
                 If aDoc IsNot Nothing Then aDoc.close(False)
             End Try
