@@ -236,7 +236,7 @@ Friend Class JalvoDor_GlobalLibFunctions
 
                 ' A .mnl with the same base name as the .cuix is renamed to "<name>.mnl_renamed"
                 ' during loading and renamed back in Finally.
-                If My.Computer.FileSystem.FileExists(Replace(MenuFullFileName, ".cuix", ".mnl", Compare:=CompareMethod.Text)) Then ' is cui-Format
+                If MenuFullFileName.EndsWith(".cuix", StringComparison.OrdinalIgnoreCase) AndAlso My.Computer.FileSystem.FileExists(Replace(MenuFullFileName, ".cuix", ".mnl", Compare:=CompareMethod.Text)) Then ' is cui-Format
                     ' Dropping 5 characters removes ".cuix": "C:\M\x.cuix" gives "C:\M\x.mnl".
                     RenamedFullFile = Left(MenuFullFileName, MenuFullFileName.Length - 5) & ".mnl"
                     ' RenameFile takes a bare new name, so Mid starts after the last backslash:
