@@ -312,7 +312,7 @@ Friend Class JalvoDor_GlobalLibFunctions
                 prevRetMsg &= "Error handling Cfg-File '" & CfgFullFileName & "'" & vbCrLf
             End If
         Catch ex As Exception
-            RetMsg &= ex.Message & vbCrLf
+            prevRetMsg &= ex.Message & vbCrLf
         End Try
         RetMsg = prevRetMsg
     End Function
