@@ -7,7 +7,7 @@ Public Class UC_ImgTriState
     ''' One Wingdings character per state, picked at enum value plus one; the order must follow the
     ''' enum.
     ''' </summary>
-    Const pStateChar As String = "FCF"
+    Const pStateChar As String = "FCD"
     Public Enum State
         isUnknown = 0
         isOK = 1

@@ -70,7 +70,7 @@ Public Class ToolsTests
     <Theory>
     <InlineData(State.isUnknown, "F", "Yellow")>
     <InlineData(State.isOK, "C", "Green")>
-    <InlineData(State.isNotOK, "F", "Red")>
+    <InlineData(State.isNotOK, "D", "Red")>
     Public Sub TriState_ShowsEachStateInItsColour(ByVal Value As State, ByVal Text As String, ByVal Colour As String)
         Using Indicator As New UC_ImgTriState
             Indicator.CurrentState = Value
