@@ -14,7 +14,7 @@ Public Class F_Main
 
   Private pAcadProcess As Process = Nothing
   ''' <summary>
-  ''' This delegate carries the exit notification to the UI thread (see 872).
+  ''' This delegate carries the exit notification to the UI thread (see pAcadProcess_Exited).
   ''' </summary>
   Private pAcadExitedDelegate As pcheckAcadExited
 
@@ -270,12 +270,13 @@ Public Class F_Main
     Dim pError As Exception = Nothing
 
     ' For example, "C:\Program Files\TORTERIOAcadAppsBaseNET\JalvoDor" resolves to "C:\Program
-    ' Files\TORTERIOAcadAppsBaseNET". The name test at 241 depends on this resolving to the
-    ' parent.
+    ' Files\TORTERIOAcadAppsBaseNET". The TORTERIOAcadAppsBaseNET name test below depends on this
+    ' resolving to the parent.
     Dim tmpTORTERIOAcadAppsPath As String = My.Computer.FileSystem.GetParentPath(My.Application.Info.DirectoryPath)
     Dim RetVal_TORTERIOApplicationsDirectoriy As String = ""
 
-    ' Stored without a trailing backslash. Callers that need one append it (733, 755).
+    ' Stored without a trailing backslash. Callers that need one append it
+    ' (fillTORTERIOUpdateList, TORTERIOUpdateItem).
     If tmpTORTERIOAcadAppsPath.EndsWith("\") Then tmpTORTERIOAcadAppsPath = Strings.Left(tmpTORTERIOAcadAppsPath, tmpTORTERIOAcadAppsPath.Length - 1)
 
     If tmpTORTERIOAcadAppsPath.ToUpper.EndsWith("TORTERIOAcadAppsBaseNET".ToUpper) Then
@@ -510,7 +511,8 @@ Public Class F_Main
             End If
 
             ' Only releases 18, 19 and 20 are accepted. Keep this range in step with the ProgID
-            ' cases at 563, or a connected session could have no matching COM class.
+            ' cases in CMD_AcadCfg_ApplicationsToLoad_Start_Click, or a connected session could
+            ' have no matching COM class.
             If Val(uAc) > 17 AndAlso Val(uAc) <= 20 Then
               pAcadExitedDelegate = AddressOf pAcadExited_EventHandler
               pAcadProcess.EnableRaisingEvents = True
@@ -742,7 +744,7 @@ Public Class F_Main
         Dim AppList As New Collection
 
         For Each tmpDir As String In CHKLST_TORTERIOUpdate_ApplicationsToUpdate.CheckedItems
-          ' List entries are folder paths relative to the install path (see 740).
+          ' List entries are folder paths relative to the install path (see fillTORTERIOUpdateList).
           Dim CompleteCfgFileName As String = My.Computer.FileSystem.CombinePath(My.Computer.FileSystem.CombinePath(My.Settings.TORTERIOAcadAppsInstallPath, tmpDir), "TORTERIO_UpdateParam.cfg")
           Dim actItem As New TORTERIOUpdateItem(CompleteCfgFileName, My.Settings.TORTERIOAcadAppsInstallPath)
 
@@ -769,7 +771,7 @@ Public Class F_Main
 
           For Each actItem As TORTERIOUpdateItem In AppList
             ' Items flagged QuitAcConfNET are held back, because finishing them requires this
-            ' program to close. They run last, at 717.
+            ' program to close. They run last, after this loop.
             If Not actItem.QuitAcConfNET Then
               L_TORTERIOUpdate_Messages.Text = "Update: " & actItem.Name
               L_TORTERIOUpdate_Messages.Refresh()
@@ -906,7 +908,7 @@ Public Class F_Main
 
     Private ReadOnly Property Param() As String
       Get
-        ' The placeholder is replaced by the install path, which always ends in a backslash (755).
+        ' The placeholder is replaced by the install path, which always ends in a backslash (see New).
         Return pParam.Replace("%ISHAAB%", pTORTERIOAcadAppsBaseNETPath)
       End Get
     End Property
@@ -985,8 +987,9 @@ Public Class F_Main
     End If
 
     If sender IsNot Nothing Then
-      ' The reconnect goes through the delegate. The delegate is assigned at 457 before events are
-      ' enabled, so it is set whenever the process has raised the event.
+      ' The reconnect goes through the delegate. The delegate is assigned in
+      ' CMD_AcadCfg_ConnectToAcad_Click before events are enabled, so it is set whenever the
+      ' process has raised the event.
       Me.Invoke(pAcadExitedDelegate)
     Else
       checkAcadStarted()
