@@ -2,7 +2,7 @@ Imports TORTERIO
 Imports TORTERIO.TORTERIOTools
 Imports State = TORTERIO.UC_ImgTriState.State
 
-''' <summary>One test a job of JOBS.md, through F_Main as the program starts it.</summary>
+''' <summary>One test for each task of the program, through F_Main as the program starts it.</summary>
 Public Class JobTests
     Public Sub New()
         ResetTree()
@@ -26,7 +26,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job1_StartRunsTheChecksOnBasicOptions()
+    Public Sub StartRunsTheChecksOnBasicOptions()
         TORTERIO.My.Settings.TORTERIOAppLanguage = ""
         Run(Sub(Frm)
                 Assert.Same(Frm.PAN_BasicOptions, PageInFront(Frm))
@@ -39,7 +39,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job2_ChosenLanguageIsStoredAndKept()
+    Public Sub ChosenLanguageIsStoredAndKept()
         TORTERIO.My.Settings.TORTERIOAppLanguage = ""
         ' The texts are read from resources\res.mdb beside the exe; where it cannot be read, the
         ' logged failure is the one of opening that file.
@@ -59,7 +59,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job3_FolderFailureAtStartShowsItsMessageAndCloses()
+    Public Sub FolderFailureAtStartShowsItsMessageAndCloses()
         IO.File.Delete(IO.Path.Combine(BaseDir, "TORTERIO_Update", "TORTERIO_Update.exe"))
         Run(Sub(Frm)
                 Assert.False(Frm.Visible)
@@ -69,7 +69,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job4_PageButtonsBringTheirPagesForwardAndExitCloses()
+    Public Sub PageButtonsBringTheirPagesForwardAndExitCloses()
         Run(Sub(Frm)
                 Frm.CMD_AcadCfg.PerformClick()
                 Assert.Same(Frm.PAN_AcadCfg, PageInFront(Frm))
@@ -83,7 +83,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job5_ConnectListsTheModulesForTheRunningRelease()
+    Public Sub ConnectListsTheModulesForTheRunningRelease()
         WriteAcadModule("ModA")
         WriteFile("ModB/JalvoDor_18_02_x64.cfg", "APPNAME=ModB")
         StartAcad()
@@ -98,7 +98,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job6_CheckAllAndUncheckAllOnBothLists()
+    Public Sub CheckAllAndUncheckAllOnBothLists()
         WriteAcadModule("ModA")
         WriteAcadModule("ModB")
         WriteUpdateModule("ModA")
@@ -120,7 +120,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job7_ConfigureLoadsCheckedModulesAndUnloadsUncheckedOnes()
+    Public Sub ConfigureLoadsCheckedModulesAndUnloadsUncheckedOnes()
         WriteAcadModule("ModA")
         WriteAcadModule("ModB")
         StartAcad()
@@ -149,7 +149,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job8_AcadExitReconnects()
+    Public Sub AcadExitReconnects()
         WriteAcadModule("ModA")
         StartAcad()
         Run(Sub(Frm)
@@ -164,7 +164,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job9_UpdatePageListsModulesWithUpdateInformation()
+    Public Sub UpdatePageListsModulesWithUpdateInformation()
         WriteUpdateModule("ModA")
         WriteUpdateModule("ModB")
         WriteFile("ModC/readme.txt", "no update information")
@@ -176,7 +176,7 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job10_StartUpdateRunsEachUpdaterThenItsRegistration()
+    Public Sub StartUpdateRunsEachUpdaterThenItsRegistration()
         WriteUpdateModule("ModA")
         WriteUpdateModule("ModB")
         WriteFile("ModA/TORTERIOWinReg.bat", "touch %1registered.txt")
@@ -191,16 +191,16 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub Job11_MessagesShowsTheNewOnesToBeShownInOneBox()
+    Public Sub MessagesShowsTheNewOnesToBeShownInOneBox()
         Run(Sub(Frm)
                 Dim LastID As Long = TORTERIOMessaging.MessagesLastID
-                TORTERIOMessaging.MessageAdd("first", "Job11")
-                TORTERIOMessaging.MessageAdd("logged only", "Job11", , TORTERIOMessaging.MsgTypes.mtText)
-                TORTERIOMessaging.MessageAdd("second", "Job11", New InvalidOperationException("inner"))
+                TORTERIOMessaging.MessageAdd("first", "ShowTest")
+                TORTERIOMessaging.MessageAdd("logged only", "ShowTest", , TORTERIOMessaging.MsgTypes.mtText)
+                TORTERIOMessaging.MessageAdd("second", "ShowTest", New InvalidOperationException("inner"))
                 TORTERIOMessaging.MessagesShow(LastID)
                 Dim Box As String = Assert.Single(Boxes)
-                Assert.Contains("first" & vbNewLine & "(Job11)", Box)
-                Assert.Contains("second" & vbNewLine & "(Job11)" & vbNewLine & "inner", Box)
+                Assert.Contains("first" & vbNewLine & "(ShowTest)", Box)
+                Assert.Contains("second" & vbNewLine & "(ShowTest)" & vbNewLine & "inner", Box)
                 Assert.DoesNotContain("logged only", Box)
             End Sub, WithForm:=False)
     End Sub
